@@ -36,6 +36,7 @@ namespace PlugIn
 			public void doIt()
 			{
 				initDb();
+				getToday();
 				dbManDoctor.sql = "update 住院_新增医嘱表 set 医嘱属性='长期' where 开始日期>='" + today + "'";
 				dbManDoctor.doSql();
 				dbManDoctor.sql = "update 住院_新增医嘱表 set 医嘱属性='临时' where 频次='.' and 开始日期>='" + today + "'";
@@ -54,7 +55,7 @@ namespace PlugIn
 				dbManDoctor.sql = "select DATEPART(dd, GETDATE())  value";
 				string day = dbManDoctor.getTable().Rows[0][0].ToString();
 
-				today = year + month + day;
+				today = year + month.PadLeft(2, '0') + day.PadLeft(2, '0');
 
 			}
 			public TDbEx dbManDoctor = new TDbEx();
@@ -1043,7 +1044,7 @@ namespace PlugIn
 
 						try
 						{
-							myCmd = new OleDbCommand(RecipeSql, myConnection);
+							myCmd = new OleDbCommand(RecipeSql, connhisnet);
 							for (y1 = 0; y1 < RecipeValues.Count; y1++)
 								myCmd.Parameters.AddWithValue("?", RecipeValues[y1]);
 							myCmd.ExecuteNonQuery();
@@ -2004,7 +2005,10 @@ namespace PlugIn
 		/// <param name="StoppedTime">当前时间</param>
 		private void CancelPrescribeFirst(string[] ExecuteCancel, OleDbConnection conn, string StoppedDate, string StoppedTime)
 		{
-
+			int stops = TotalCountStop;
+			StopPrescribeFirst(ExecuteCancel, conn, StoppedDate, StoppedTime);	// 作废同停嘱记入医嘱废止表
+			TotalCountCancel += TotalCountStop - stops;
+			TotalCountStop = stops;
 		}
 
 		#endregion
