@@ -135,9 +135,12 @@ Namespace DevComponents.DotNetBar
         Public GroupImages As ImageList
         Public GroupSpacing As Integer
         Public ThemeAware As Boolean
+        Private mShown As Boolean
 
         Protected Overrides Sub OnCreateControl()
             MyBase.OnCreateControl()
+            If mShown Then Exit Sub
+            mShown = True
             AutoScroll = True
             BackgroundStyle.ApplyTo(Me)
             If BackgroundStyle.Border = eBorderType.SingleLine Then BorderStyle = BorderStyle.FixedSingle
@@ -155,6 +158,7 @@ Namespace DevComponents.DotNetBar
                     btn.AutoSize = False
                     btn.Bounds = New Rectangle(4, by, w - 10, 24)
                     btn.TextAlign = ContentAlignment.MiddleLeft
+                    btn.ImageAlign = ContentAlignment.MiddleLeft
                     body.Controls.Add(btn)
                     by += 26
                 Next

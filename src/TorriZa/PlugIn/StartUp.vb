@@ -5,7 +5,7 @@ Namespace TorriZa.PlugIn
     Public Module StartUp
         Sub Main(ByVal args() As String)
             Application.EnableVisualStyles()
-            Application.Run(New UserBase.frmClientMain(SignIn(IIf(args.Length > 0, args(0), "ADMIN"))))
+            Application.Run(New UserBase.frmClientMain(SignIn(If(args.Length > 0, args(0), "ADMIN"))))
         End Sub
 
         ''' <summary>
