@@ -3,7 +3,7 @@
 ' This file: DotNetBarManager (reads the bar definition, shows the bars in the form's dock
 ' sites), Bar, DockSite and ExplorerBar.
 '
-' Bar definition (DefinitionName, a file in Application.StartupPath), the stand-in's own format:
+' Bar definition (DefinitionName, a file in the program's folder), the stand-in's own format:
 '   <bars>
 '     <bar dock="Top|Left|Right|Bottom">
 '       <button name="..." text="..." />       a ButtonItem; a click raises ItemClick
@@ -58,7 +58,7 @@ Namespace DevComponents.DotNetBar
                 mDefinitionName = value
                 Bars.Clear()
                 Dim doc As New Xml.XmlDocument
-                doc.Load(IO.Path.Combine(Application.StartupPath, value))
+                doc.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, value))
                 For Each xb As Xml.XmlElement In doc.DocumentElement.SelectNodes("bar")
                     Dim b As New Bar
                     b.Dock = [Enum].Parse(GetType(DockStyle), xb.GetAttribute("dock"))

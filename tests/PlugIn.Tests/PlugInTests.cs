@@ -27,12 +27,12 @@ public class PlugInTests
 		CultureInfo culture = (CultureInfo)CultureInfo.GetCultureInfo("zh-CN").Clone();
 		culture.DateTimeFormat.ShortDatePattern = "yyyy-M-d";
 		Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture = culture;
-		Rows("fgmzdb", "DELETE FROM 门诊_处方临时帐");
-		Rows("doctor", "DELETE FROM 住院_新增医嘱表; DELETE FROM 住院_医嘱废止表");
+		Sql("fgmzdb", "DELETE FROM 门诊_处方临时帐");
+		Sql("doctor", "DELETE FROM 住院_新增医嘱表; DELETE FROM 住院_医嘱废止表");
 		ClassPlugIn.TBase.old门诊号 = null;
 	}
 
-	static DataTable Rows(string db, string sql)
+	static DataTable Sql(string db, string sql)
 	{
 		NpgsqlConnectionStringBuilder b = new NpgsqlConnectionStringBuilder(Environment.GetEnvironmentVariable("HIS_PG") ?? "Host=localhost;Port=5432;Username=app;Password=app");
 		b.Database = db;
@@ -42,7 +42,7 @@ public class PlugInTests
 	}
 	// The rows as "col col|col col"
 	static string Text(DataTable t) { return string.Join("|", t.Rows.Cast<DataRow>().Select(r => string.Join(" ", r.ItemArray))); }
-	static int Counter(string name) { return (int)Rows("fghisdb", "SELECT 编码序号 FROM 编码_流水号 WHERE 编码名称='" + name + "'").Rows[0][0]; }
+	static int Counter(string name) { return (int)Sql("fghisdb", "SELECT 编码序号 FROM 编码_流水号 WHERE 编码名称='" + name + "'").Rows[0][0]; }
 
 	static string Sub(string code, string name, string dose, string mark = "") { return "<SUBITEM><Mark>" + mark + "</Mark><Name>" + name + "</Name><OneDosage>" + dose + "</OneDosage><Code>" + code + "</Code></SUBITEM>"; }
 	static string Item(string frequency, string usage, string total, string assembly, params string[] subs)
@@ -84,11 +84,11 @@ public class PlugInTests
 		XmlElement a = Action("Recipe", "医生甲", Item("TID", "口服", "3", "2", Sub("Y0001", "阿莫西林胶囊", "2")),
 			Item("QD", "静滴", "3", "", Sub("Y0004", "葡萄糖注射液", "1", "皮试后"), Sub("Y0003", "氯化钠注射液", "1")));
 		Assert.Equal(Message(2, 0, 0), Submit(Outpatient, a));
-		string no = (Counter("临时处方编号")).ToString();
+		string no = Counter("临时处方编号").ToString();
 		Assert.Equal(no + " 0000000002 " + Today + " G20240001 内科 4037 01 1 Y0001 阿莫西林胶囊 0.25G*24 2 tid 口服 0.80 2 |"
 			+ no + " 0000000002 " + Today + " G20240001 内科 4037 01 2 Y0004 葡萄糖注射液 500ML*10 1 qd 静滴 4.20 1 皮试后|"
 			+ no + " 0000000002 " + Today + " G20240001 内科 4037 01 3 Y0003 氯化钠注射液 250ML*1 1 qd 静滴 3.50 3 ",
-			Text(Rows("fgmzdb", "SELECT 处方编号, 门诊号, 开方日期, 挂号编号, 医生科室, 医生工号, 药房代码, 处方序号, 代码, 名称, 规格, 剂量, 频次, 途径, 单价, 数量, 项目备注 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
+			Text(Sql("fgmzdb", "SELECT 处方编号, 门诊号, 开方日期, 挂号编号, 医生科室, 医生工号, 药房代码, 处方序号, 代码, 名称, 规格, 剂量, 频次, 途径, 单价, 数量, 项目备注 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
 		Assert.Equal(no + "|1", Attr(a.ChildNodes[1], "Executor"));
 		Assert.Equal(no + "|2", Attr(a.ChildNodes[2], "Executor"));
 		Assert.StartsWith(DateTime.Now.ToString("yyyy-M-d"), Attr(a.ChildNodes[2], "ExecuteTime"));
@@ -100,7 +100,7 @@ public class PlugInTests
 		// single: 包装量 1 gives TotalDosage x AssemblyCount, else AssemblyCount; group: OneDosage x TotalDosage / 包装量, rounded up
 		Submit(Outpatient, Action("Recipe", "医生甲", Item("TID", "口服", "3", "2", Sub("Y0003", "氯化钠注射液", "1")), Item("TID", "口服", "30", "", Sub("Y0001", "阿莫西林胶囊", "1")),
 			Item("QD", "静滴", "5", "", Sub("Y0004", "葡萄糖注射液", "4"), Sub("Y0004", "葡萄糖注射液", "5"), Sub("Y0003", "氯化钠注射液", "2"))));
-		Assert.Equal("Y0003 6|Y0001 1|Y0004 2|Y0004 3|Y0003 10", Text(Rows("fgmzdb", "SELECT 代码, 数量 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
+		Assert.Equal("Y0003 6|Y0001 1|Y0004 2|Y0004 3|Y0003 10", Text(Sql("fgmzdb", "SELECT 代码, 数量 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
 	}
 
 	[Fact]
@@ -113,7 +113,7 @@ public class PlugInTests
 		((XmlElement)a.ChildNodes[2]).SetAttribute("CancelTime", "2024-5-1 10:00:00");
 		a.InnerXml += Item("TID", "口服", "1", "1", Sub("Y0002", "维生素C片", "1"));
 		Assert.Equal(Message(1, 1, 2), Submit(Outpatient, a));
-		Assert.Equal("Y0002", Text(Rows("fgmzdb", "SELECT 代码 FROM 门诊_处方临时帐")));
+		Assert.Equal("Y0002", Text(Sql("fgmzdb", "SELECT 代码 FROM 门诊_处方临时帐")));
 	}
 
 	[Fact]
@@ -128,7 +128,7 @@ public class PlugInTests
 			+ (id + 2) + " " + head + "西药 Y0001 阿莫西林胶囊 0.25G*24 0.5 g tid 口服 1|"
 			+ (id + 3) + " " + (id + 3) + head + "西药 Y0004 葡萄糖注射液 500ML*10 0.5 ml qd 静滴 0|"
 			+ (id + 4) + " " + (id + 3) + head + "西药 Y0003 氯化钠注射液 250ML*1 1 ml qd 静滴 0",
-			Text(Rows("doctor", "SELECT 医嘱编号, 相关医嘱, 所属病区, 所属科室, 住院号, 床位号, 开方医生, 开始日期, 医嘱种类, 代码, 名称, 规格, 剂量, 单位, 频次, 途径, 自理标志 FROM 住院_新增医嘱表 ORDER BY 1")));
+			Text(Sql("doctor", "SELECT 医嘱编号, 相关医嘱, 所属病区, 所属科室, 住院号, 床位号, 开方医生, 开始日期, 医嘱种类, 代码, 名称, 规格, 剂量, 单位, 频次, 途径, 自理标志 FROM 住院_新增医嘱表 ORDER BY 1")));
 		Assert.Equal(new[] { (id + 1).ToString(), (id + 2).ToString(), (id + 3) + "|" + (id + 4) }, a.ChildNodes.Cast<XmlNode>().Skip(1).Select(n => Attr(n, "Executor")));
 	}
 
@@ -137,7 +137,7 @@ public class PlugInTests
 	{
 		Submit(Inpatient, Action("Prescribe", "医生乙", Item(".", "口服", "", "", Sub("Y0001", "阿莫西林胶囊", "1")), Item("QD", "", "", "", Sub(".J00103", "腹部彩超", "1")),
 			Named(".T00002", "一级护理", "QD"), Item("BID", "静滴", "", "", Sub("Y0003", "氯化钠注射液", "1"))));
-		Assert.Equal("Y0001 临时 |J00103 临时 qd|T00002 长期 次|Y0003 长期 bid", Text(Rows("doctor", "SELECT 代码, 医嘱属性, 频次 FROM 住院_新增医嘱表 ORDER BY 医嘱编号")));
+		Assert.Equal("Y0001 临时 |J00103 临时 qd|T00002 长期 次|Y0003 长期 bid", Text(Sql("doctor", "SELECT 代码, 医嘱属性, 频次 FROM 住院_新增医嘱表 ORDER BY 医嘱编号")));
 	}
 
 	[Fact]
@@ -145,23 +145,23 @@ public class PlugInTests
 	{
 		Assert.Equal(Message(3, 0, 0), Submit(Inpatient, Action("Annex", "医生乙", Named(".T00002", "一级护理", "QD"), Item("TID", "口服", "", "", Sub("Y0001", "阿莫西林胶囊", "1")),
 			Item("QD", "静滴", "", "", Sub("Y0004", "葡萄糖注射液", "1"), Sub("Y0003", "氯化钠注射液", "1")))));
-		Assert.Equal("T00002 |Y0001 出院|Y0004 出院|Y0003 出院", Text(Rows("doctor", "SELECT 代码, 途径 FROM 住院_新增医嘱表 ORDER BY 医嘱编号")));
+		Assert.Equal("T00002 |Y0001 出院|Y0004 出院|Y0003 出院", Text(Sql("doctor", "SELECT 代码, 途径 FROM 住院_新增医嘱表 ORDER BY 医嘱编号")));
 	}
 
 	[Fact]
 	public void InpatientStopsAndCancelsAreRecordedAndCounted()
 	{
 		Assert.Equal(Message(0, 1, 2), Submit(Inpatient, Action("Prescribe", "医生乙"), "stop:1001||1001", "cancel:1002||1002", "cancel:1003|2024-5-2 8:00:00|1003"));
-		Assert.Equal("1001 Z0001 8008|1002 Z0001 8008|1003 Z0001 8008", Text(Rows("doctor", "SELECT 医嘱编号, 住院号, 停嘱医生 FROM 住院_医嘱废止表 ORDER BY 1")));
-		Assert.Equal("20240502", Text(Rows("doctor", "SELECT 停止日期 FROM 住院_医嘱废止表 WHERE 医嘱编号 = 1003")));
+		Assert.Equal("1001 Z0001 8008|1002 Z0001 8008|1003 Z0001 8008", Text(Sql("doctor", "SELECT 医嘱编号, 住院号, 停嘱医生 FROM 住院_医嘱废止表 ORDER BY 1")));
+		Assert.Equal("20240502", Text(Sql("doctor", "SELECT 停止日期 FROM 住院_医嘱废止表 WHERE 医嘱编号 = 1003")));
 	}
 
 	[Fact]
 	public void B3_DurationSetsTodaysOrdersLongTermAndDotFrequencyTemporary()
 	{
-		Rows("doctor", "INSERT INTO 住院_新增医嘱表 (医嘱编号, 医嘱属性, 频次, 开始日期) VALUES (1, '?', 'qd', '" + Today + "'), (2, '?', '.', '" + Today + "'), (3, '?', 'qd', '20240101')");
+		Sql("doctor", "INSERT INTO 住院_新增医嘱表 (医嘱编号, 医嘱属性, 频次, 开始日期) VALUES (1, '?', 'qd', '" + Today + "'), (2, '?', '.', '" + Today + "'), (3, '?', 'qd', '20240101')");
 		new ClassPlugIn().updatePrescribeDurationProperty();
-		Assert.Equal("1 长期|2 临时|3 ?", Text(Rows("doctor", "SELECT 医嘱编号, 医嘱属性 FROM 住院_新增医嘱表 ORDER BY 1")));
+		Assert.Equal("1 长期|2 临时|3 ?", Text(Sql("doctor", "SELECT 医嘱编号, 医嘱属性 FROM 住院_新增医嘱表 ORDER BY 1")));
 	}
 
 	[Fact]
@@ -169,7 +169,7 @@ public class PlugInTests
 	{
 		Assert.Equal("'血常规', 申请成功", Upload("血常规", "0000000002"));
 		Assert.Matches("^8\\d+ 0000000002 " + Today + " \\d{6} G20240001 01 内科 内科 4037 4037 1 5 H00042 血常规 次 次 15.00 1 1 1$",
-			Text(Rows("fgmzdb", "SELECT 处方编号, 门诊号, 开方日期, 开方时间, 挂号编号, 挂号代码, 挂号科室, 医生科室, 医生工号, 录入工号, 处方序号, 类别, 代码, 名称, 规格, 单位, 单价, 数量, 报销标志, 核对标志 FROM 门诊_处方临时帐")));
+			Text(Sql("fgmzdb", "SELECT 处方编号, 门诊号, 开方日期, 开方时间, 挂号编号, 挂号代码, 挂号科室, 医生科室, 医生工号, 录入工号, 处方序号, 类别, 代码, 名称, 规格, 单位, 单价, 数量, 报销标志, 核对标志 FROM 门诊_处方临时帐")));
 	}
 
 	[Fact]
@@ -178,7 +178,7 @@ public class PlugInTests
 		Assert.Equal("'r谷氨酰转汰酶GGT', 申请成功\n'乳酸脱氢酶LDH', 申请成功", Upload("肝功能三号", "0000000002"));
 		Upload("血常规", "0000000002");
 		Upload("凝血三项", "0000000003");
-		DataTable t = Rows("fgmzdb", "SELECT 处方编号, 门诊号, 处方序号, 代码 FROM 门诊_处方临时帐 ORDER BY 门诊号, 处方序号");
+		DataTable t = Sql("fgmzdb", "SELECT 处方编号, 门诊号, 处方序号, 代码 FROM 门诊_处方临时帐 ORDER BY 门诊号, 处方序号");
 		string first = t.Rows[0][0].ToString(), next = t.Rows[3][0].ToString();
 		Assert.NotEqual(first, next);
 		Assert.Equal(first + " 0000000002 1 031505|" + first + " 0000000002 2 031501|" + first + " 0000000002 3 H00042|" + next + " 0000000003 1 H00220", Text(t));
@@ -190,7 +190,7 @@ public class PlugInTests
 		Assert.Equal("无法获取挂号信息，因为在门诊_挂号数据表中不存在门诊号为: '0000009999',的数据", Upload("血常规", "0000009999"));
 		Assert.Equal("无法获取医生信息，因为在代码_医生信息表中不存在工号为: 9999的数据", Upload("血常规", "0000000002", "9999"));
 		Assert.Equal("无法获取项目信息，因为在代码_收费项目表中不存在代码为: J00002的数据", Upload("胃镜", "0000000002"));
-		Assert.Equal(0, Rows("fgmzdb", "SELECT * FROM 门诊_处方临时帐").Rows.Count);
+		Assert.Equal(0, Sql("fgmzdb", "SELECT * FROM 门诊_处方临时帐").Rows.Count);
 	}
 
 	[Fact]
@@ -211,7 +211,7 @@ public class PlugInTests
 	{
 		Assert.Equal("无法获得类型信息或指定药房没有\"\"。", Submit(Outpatient, Action("Recipe", "医生甲", Item("TID", "口服", "1", "1", Sub("Y9999", "无此药", "1")))));
 		Assert.Equal("无法获得医生姓名或工号。", Submit(Inpatient, Action("Prescribe", "医生丙", Item("TID", "口服", "", "", Sub("Y0001", "阿莫西林胶囊", "1")))));
-		Assert.Equal(0, Rows("fgmzdb", "SELECT * FROM 门诊_处方临时帐").Rows.Count + Rows("doctor", "SELECT * FROM 住院_新增医嘱表").Rows.Count);
+		Assert.Equal(0, Sql("fgmzdb", "SELECT * FROM 门诊_处方临时帐").Rows.Count + Sql("doctor", "SELECT * FROM 住院_新增医嘱表").Rows.Count);
 	}
 
 	[Fact]
@@ -232,6 +232,7 @@ public class PlugInTests
 
 	static FormSelect Select()
 	{
+		Directory.CreateDirectory("c:");	// GetActionNode saves c:\ttt.xml, under MONO_IOMAP=all c:/ttt.xml in the working folder
 		FormSelect form = new FormSelect(Global("").DocumentElement);
 		form.住院号 = "Z0001";
 		form.StartTime = new DateTime(2024, 5, 1);

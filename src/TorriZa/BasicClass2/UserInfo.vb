@@ -4,7 +4,7 @@ Namespace TorriZa.BasicClass2
     ''' </summary>
     Public Class UserInfo
         Public ResHas As New Hashtable
-        Public AppPath As String = Application.StartupPath
+        Public AppPath As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
         Public ParentForm As Object
         Public UserCode As String
         Public UserName As String
