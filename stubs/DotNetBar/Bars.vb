@@ -12,7 +12,6 @@
 '   </bars>
 ' A bar of buttons is a row of buttons; a bar of containers is a row of page buttons under the
 ' page shown. Every button is named like its item.
-Imports System.Collections.ObjectModel
 
 Namespace DevComponents.DotNetBar
 

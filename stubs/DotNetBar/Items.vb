@@ -3,7 +3,6 @@
 ' This file: the items (BaseItem, ButtonItem, DockContainerItem, ExplorerBarGroupItem), their
 ' collection, the style objects and the enums. Each item shows itself as a plain WinForms Button
 ' named like the item, so a click on it (or Button.PerformClick) raises the item's Click.
-Imports System.Collections.ObjectModel
 
 Namespace DevComponents.DotNetBar
 

@@ -419,6 +419,7 @@ Public Class frmClientMain
                     Dim lvFrmAlterTable As frmAlterTable
                     lvFrmAlterTable = New frmAlterTable(cUserInfo)
                     lvFrmAlterTable.ShowDialog()
+                    lvFrmAlterTable.Dispose()
             End Select
 
         Catch ex As Exception
