@@ -822,7 +822,7 @@ namespace PlugIn
 		/// <returns></returns>
 		private string PrescribeSubmitRecipe(string[] ExecuteStop, string[] ExecuteCancel)
 		{
-			TotalCount = 0;
+			TotalCount = TotalCountStop = TotalCountCancel = 0;
 
 			string myConn = "PROVIDER=SQLOLEDB.1;Data Source=203.0.113.10;User ID=doctor;Password=;Initial Catalog=doctor";
 			OleDbConnection myConnection = new OleDbConnection(myConn);
@@ -1002,10 +1002,10 @@ namespace PlugIn
 						RecipeValues = new ArrayList();
 
 						g = m;
-						GetPrescribeAttributes(nodeData.ChildNodes[z], 0);
 
 						for (w = 0; w < nodeData.ChildNodes[z].ChildNodes.Count; w++)
 						{
+							GetPrescribeAttributes(nodeData.ChildNodes[z], w);
 							ManagerSql = RecipeSql + "'" + EntryID + "', '" + EntryID + "', '" + MedicineStore + "', NULL,";
 
 							RecipeQuantity = nodeData.ChildNodes[z].Attributes.GetNamedItem("TotalDosage").Value.Trim();
@@ -1081,7 +1081,7 @@ namespace PlugIn
 		/// <returns></returns>
 		private string PrescribeSubmitPrescribe(string[] ExecuteStop, string[] ExecuteCancel)
 		{
-			TotalCount = 0;
+			TotalCount = TotalCountStop = TotalCountCancel = 0;
 
 			string myConn = "PROVIDER=SQLOLEDB.1;Data Source=hisdb.example;User ID=doctor;Password=;Initial Catalog=doctor";
 			OleDbConnection myConnection = new OleDbConnection(myConn);
@@ -1923,6 +1923,7 @@ namespace PlugIn
 				// 本次查询的医嘱中没有一个已在作废表中
 				for (int m = 0; m < ExecuteStop.Length; m++)
 				{
+					GetStopDateTime(oldCanceled[m, 1], StoppedDate, StoppedTime, out doctorStop, out timeStop);
 					AmendPrescribeStopCall +=
 						"INSERT INTO 住院_医嘱废止表 (医嘱编号,住院号,停止日期,停止时间,停嘱医生,提交日期,提交时间,处理标志) VALUES (" +
 						"?,?,'" + doctorStop + "','" + timeStop + "','" + EntryID + "','" + StoppedDate + "','" + StoppedTime + "',0 );";
@@ -1950,26 +1951,7 @@ namespace PlugIn
 				{
 					if (oldCanceled[z, 3].Trim() == "1") continue;
 
-					try
-					{
-						doctorStop = DateTime.Parse(oldCanceled[z, 1].Trim()).ToShortDateString();
-						timeStop = DateTime.Parse(oldCanceled[z, 1].Trim()).ToLongTimeString();
-
-						string[] myDay = doctorStop.Split(new char[] { '-', '-' });
-						string[] myTime = timeStop.Split(new char[] { ':', ':' });
-
-						doctorStop = myDay[0] + (myDay[1].Length == 1 ? "0" + myDay[1] : myDay[1]) + (myDay[2].Length == 1 ? "0" + myDay[2] : myDay[2]);
-						timeStop = "";
-
-						if (myTime.Length == 3) timeStop = myTime[0] + (myTime[1].Length == 1 ? "0" + myTime[1] : myTime[1]) + (myTime[2].Length == 1 ? "0" + myTime[2] : myTime[2]);
-						else if (myTime.Length == 2) timeStop = myTime[0] + (myTime[1].Length == 1 ? "0" + myTime[1] : myTime[1]) + "00";
-						else if (myTime.Length == 1) timeStop = myTime[0] + "0000";
-					}
-					catch
-					{
-						doctorStop = StoppedDate;
-						timeStop = StoppedTime;
-					}
+					GetStopDateTime(oldCanceled[z, 1], StoppedDate, StoppedTime, out doctorStop, out timeStop);
 
 
 					AmendPrescribeStopCall +=
@@ -1994,6 +1976,33 @@ namespace PlugIn
 
 
 			// 最后操作医嘱表SQL在提交方法里面完成
+		}
+
+		/// <summary>
+		/// 停止日期和时间取停止标识的时间部分，没有时取提交日期和时间
+		/// </summary>
+		private void GetStopDateTime(string StopTime, string StoppedDate, string StoppedTime, out string doctorStop, out string timeStop)
+		{
+			try
+			{
+				doctorStop = DateTime.Parse(StopTime.Trim()).ToShortDateString();
+				timeStop = DateTime.Parse(StopTime.Trim()).ToLongTimeString();
+
+				string[] myDay = doctorStop.Split(new char[] { '-', '-' });
+				string[] myTime = timeStop.Split(new char[] { ':', ':' });
+
+				doctorStop = myDay[0] + (myDay[1].Length == 1 ? "0" + myDay[1] : myDay[1]) + (myDay[2].Length == 1 ? "0" + myDay[2] : myDay[2]);
+				timeStop = "";
+
+				if (myTime.Length == 3) timeStop = myTime[0] + (myTime[1].Length == 1 ? "0" + myTime[1] : myTime[1]) + (myTime[2].Length == 1 ? "0" + myTime[2] : myTime[2]);
+				else if (myTime.Length == 2) timeStop = myTime[0] + (myTime[1].Length == 1 ? "0" + myTime[1] : myTime[1]) + "00";
+				else if (myTime.Length == 1) timeStop = myTime[0] + "0000";
+			}
+			catch
+			{
+				doctorStop = StoppedDate;
+				timeStop = StoppedTime;
+			}
 		}
 
 		/// <summary>

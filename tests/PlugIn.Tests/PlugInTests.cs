@@ -97,10 +97,10 @@ public class PlugInTests
 	[Fact]
 	public void RecipeQuantitiesFollowPackageSize()
 	{
-		// single: 包装量 1 gives TotalDosage x AssemblyCount, else AssemblyCount; group: OneDosage x TotalDosage / 包装量, rounded up
+		// single: 包装量 1 gives TotalDosage x AssemblyCount, else AssemblyCount; group: OneDosage x TotalDosage / 包装量, rounded up, 剂量 each item's own
 		Submit(Outpatient, Action("Recipe", "医生甲", Item("TID", "口服", "3", "2", Sub("Y0003", "氯化钠注射液", "1")), Item("TID", "口服", "30", "", Sub("Y0001", "阿莫西林胶囊", "1")),
 			Item("QD", "静滴", "5", "", Sub("Y0004", "葡萄糖注射液", "4"), Sub("Y0004", "葡萄糖注射液", "5"), Sub("Y0003", "氯化钠注射液", "2"))));
-		Assert.Equal("Y0003 6|Y0001 1|Y0004 2|Y0004 3|Y0003 10", Text(Sql("fgmzdb", "SELECT 代码, 数量 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
+		Assert.Equal("Y0003 6 1|Y0001 1 1|Y0004 2 4|Y0004 3 5|Y0003 10 2", Text(Sql("fgmzdb", "SELECT 代码, 数量, 剂量 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
 	}
 
 	[Fact]
@@ -149,11 +149,14 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void InpatientStopsAndCancelsAreRecordedAndCounted()
+	public void InpatientStopsAndCancelsAreRecordedAndCountedPerCall()
 	{
-		Assert.Equal(Message(0, 1, 2), Submit(Inpatient, Action("Prescribe", "医生乙"), "stop:1001||1001", "cancel:1002||1002", "cancel:1003|2024-5-2 8:00:00|1003"));
-		Assert.Equal("1001 Z0001 8008|1002 Z0001 8008|1003 Z0001 8008", Text(Sql("doctor", "SELECT 医嘱编号, 住院号, 停嘱医生 FROM 住院_医嘱废止表 ORDER BY 1")));
-		Assert.Equal("20240502", Text(Sql("doctor", "SELECT 停止日期 FROM 住院_医嘱废止表 WHERE 医嘱编号 = 1003")));
+		ClassPlugIn plugIn = new ClassPlugIn();
+		Assert.Equal(Message(0, 1, 2), plugIn.PrescribeSubmit(Inpatient, Action("Prescribe", "医生乙"), new[] { "1001||1001" }, new[] { "1002||1002", "1003|2024-5-2 8:00:00|1003" }, "01"));
+		Assert.Equal(Message(0, 0, 0), plugIn.PrescribeSubmit(Inpatient, Action("Prescribe", "医生乙"), new string[0], new string[0], "01"));
+		// a patient's first stop, with no time of its own, is dated with the submit
+		Assert.Equal("1001 Z0001 8008 " + Today + "|1002 Z0001 8008 " + Today + "|1003 Z0001 8008 20240502",
+			Text(Sql("doctor", "SELECT 医嘱编号, 住院号, 停嘱医生, 停止日期 FROM 住院_医嘱废止表 ORDER BY 1")));
 	}
 
 	[Fact]
@@ -173,6 +176,15 @@ public class PlugInTests
 	}
 
 	[Fact]
+	public void EveryUploadItemIsRequested()
+	{
+		string[] answers = typeof(ClassPlugIn).GetMethods().Where(m => m.Name.StartsWith("Upload_")).SelectMany(m => Upload(m.Name.Substring(7), "0000000002").Split('\n')).ToArray();
+		Assert.Equal(23, answers.Length);	// 15 methods, 肝功能一号 to 三号 with 5, 4 and 2 items
+		Assert.All(answers, a => Assert.EndsWith(" 申请成功", a));
+		Assert.Equal(answers.Length, Sql("fgmzdb", "SELECT * FROM 门诊_处方临时帐").Rows.Count);
+	}
+
+	[Fact]
 	public void UploadSequenceRisesForAPatientAndRestartsForTheNext()
 	{
 		Assert.Equal("'r谷氨酰转汰酶GGT', 申请成功\n'乳酸脱氢酶LDH', 申请成功", Upload("肝功能三号", "0000000002"));
@@ -189,7 +201,7 @@ public class PlugInTests
 	{
 		Assert.Equal("无法获取挂号信息，因为在门诊_挂号数据表中不存在门诊号为: '0000009999',的数据", Upload("血常规", "0000009999"));
 		Assert.Equal("无法获取医生信息，因为在代码_医生信息表中不存在工号为: 9999的数据", Upload("血常规", "0000000002", "9999"));
-		Assert.Equal("无法获取项目信息，因为在代码_收费项目表中不存在代码为: J00002的数据", Upload("胃镜", "0000000002"));
+		Assert.Equal("无法获取项目信息，因为在代码_收费项目表中不存在代码为: X99999的数据", Assert.Throws<Exception>(() => new ClassPlugIn { PlugInMedicID = "4037" }.zgUpload常规(Global("0000000002").DocumentElement, null, "X99999")).Message);
 		Assert.Equal(0, Sql("fgmzdb", "SELECT * FROM 门诊_处方临时帐").Rows.Count);
 	}
 
