@@ -118,16 +118,29 @@ Public Class RuleTests
         Assert.Equal("Condition: 1=1  AND spot_num='01' AND room_num='003' AND subject='SX'", Last())
     End Sub
 
-    ' A grade adds the grade term (not while the grade box is hidden); the place tree in source mode is rebuilt for the
-    ' grade and gets the grade itself.
+    ' A grade adds the grade term (not while the grade box is hidden), which after 更新数据库 selects that grade's students;
+    ' the place tree in source mode is rebuilt for the grade and gets the grade itself.
     <Fact>
     Public Sub GradeBox_AddsGradeTermOrRebuildsPlaceTreeAndSendsGrade()
         If Remote() Then Return
         Dim t As frmBarTree = NewTree("地区学校树", True)
-        Assert.Equal({"<全部>", "2024级", "2025级", "2026级"}, t.cboGrade.Items.Cast(Of DataRowView)().Select(Function(r) r("m")))
-        ClickRow(t, "兰州市")
-        t.cboGrade.SelectedIndex = 1
-        Assert.Equal("Condition: 1=1  AND reg_code='621' AND COALESCE(NULLIF(Student.EnterDate,''),'200'+LEFT(Student.stu_code,1))='2024'", Last())
+        Assert.Equal({"<全部>", "2004级", "2005级", "2006级"}, t.cboGrade.Items.Cast(Of DataRowView)().Select(Function(r) r("m")))
+        ClickRow(t, "兰州市", True)
+        ClickRow(t, "兰州市/兰州第二中学")
+        t.cboGrade.SelectedIndex = 2
+        Assert.Equal("Condition: 1=1  AND reg_code='621' AND sch_code='621002' AND COALESCE(NULLIF(Student.EnterDate,''),'200'+LEFT(Student.stu_code,1))='2005'", Last())
+        U.DBAccess.QueryData(UndoUpdate)
+        Try
+            OnModal(Reply(DialogResult.Yes))
+            Using lvAlter As New frmAlterTable(U)
+                lvAlter.Show()
+                lvAlter.btnSure.PerformClick()
+            End Using
+            Dim lvStudents As DataTable = U.DBAccess.QueryData("SELECT stu_name FROM Student WHERE " & Last().Substring("Condition:".Length)).Tables(0)
+            Assert.Equal({"李四"}, lvStudents.Rows.Cast(Of DataRow)().Select(Function(r) r(0)))
+        Finally
+            U.DBAccess.QueryData(UndoUpdate)
+        End Try
 
         t.CreateTree("地区学校树", False, Host)
         ClickRow(t, "兰州市")
@@ -136,7 +149,7 @@ Public Class RuleTests
 
         t.CreateTree("考场考点学校树", True, Host, True)
         t.cboGrade.SelectedIndex = 1
-        Assert.Equal("Grade:2024", Last())
+        Assert.Equal("Grade:2004", Last())
         Assert.Equal("第003考场", Children(t, "兰州第一考点"))
         Assert.Equal("第001考场", Children(t, "天水第一考点"))
     End Sub

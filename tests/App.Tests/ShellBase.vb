@@ -24,6 +24,9 @@ Public Module ChildProcess
 End Module
 
 Public MustInherit Class ShellBase
+    ''' <summary>Undoes 更新数据库 (frmAlterTable).</summary>
+    Protected Const UndoUpdate As String = "ALTER TABLE Student DROP COLUMN IF EXISTS EnterDate; ALTER TABLE HisStudent DROP COLUMN IF EXISTS EnterDate; " &
+        "ALTER TABLE HisStudent ALTER COLUMN pkID TYPE varchar(20); ALTER TABLE HisStudent ALTER COLUMN Stu_Code TYPE varchar(20)"
     Protected U As UserInfo
     Protected Main As frmClientMain
     Protected Host As TreeHost

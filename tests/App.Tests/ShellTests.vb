@@ -98,10 +98,8 @@ Public Class ShellTests
     <Fact>
     Public Sub A5_UpdateDatabase_AddsEnterDateAndWidensHisStudent()
         If Remote() Then Return
-        Const Undo As String = "ALTER TABLE Student DROP COLUMN IF EXISTS EnterDate; ALTER TABLE HisStudent DROP COLUMN IF EXISTS EnterDate; " &
-            "ALTER TABLE HisStudent ALTER COLUMN pkID TYPE varchar(20); ALTER TABLE HisStudent ALTER COLUMN Stu_Code TYPE varchar(20)"
         Start()
-        U.DBAccess.QueryData(Undo)
+        U.DBAccess.QueryData(UndoUpdate)
         Try
             Dim lvStatus As String = ""
             OnModal(Sub(f)
@@ -117,7 +115,7 @@ Public Class ShellTests
             Assert.Equal("hisstudent enterdate 10|hisstudent pkid 40|hisstudent stu_code 40|student enterdate 10|student stu_code 20",
                          String.Join("|", lvColumns.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray))))
         Finally
-            U.DBAccess.QueryData(Undo)
+            U.DBAccess.QueryData(UndoUpdate)
         End Try
     End Sub
 
