@@ -17,7 +17,7 @@ static class Program
 	[STAThread]
 	static void Main(string[] args)
 	{
-		// The workstations' Windows show short dates as yyyy-M-d, which PrescribeSubmit splits on '-'.
+		// The workstations' Windows show short dates as yyyy-M-d.
 		CultureInfo culture = (CultureInfo)CultureInfo.GetCultureInfo("zh-CN").Clone();
 		culture.DateTimeFormat.ShortDatePattern = "yyyy-M-d";
 		Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture = culture;

@@ -441,8 +441,8 @@ namespace PlugIn
 			/// </summary>
 			public static void loadDoc()
 			{
-				System.IO.StreamReader sr = new System.IO.StreamReader(xmlFn, System.Text.Encoding.Default);
-				doc.Load(sr);
+				using (System.IO.StreamReader sr = new System.IO.StreamReader(xmlFn, System.Text.Encoding.Default))
+					doc.Load(sr);
 			}
 
 		}
@@ -471,6 +471,7 @@ namespace PlugIn
 				{
 					throw new Exception("在TDb中执执行存储过程时发生错误\n存储过程为：" + sql + "\n错误消息：" + err.Message);
 				}
+				finally { if (transaction == null) conn.Close(); }
 			}
 			public void doStoredProcedure(string spName)
 			{
@@ -489,6 +490,7 @@ namespace PlugIn
 				{
 					throw new Exception("在TDb中执执行存储过程时发生错误\n存储过程为：" + spName + "\n错误消息：" + err.Message);
 				}
+				finally { if (transaction == null) conn.Close(); }
 			}
 			
 			public DataTable getTable()
@@ -597,6 +599,7 @@ namespace PlugIn
 				{
 					throw new Exception("在执行增删改sql语句时发生错误\nsql语句为：" + sql0 + "\n错误消息：" + err.Message);
 				}
+				finally { if (transaction == null) conn.Close(); }
 			}
 			
 		}
@@ -846,8 +849,8 @@ namespace PlugIn
 			string hisnetg = "PROVIDER=SQLOLEDB.1;Data Source=203.0.113.10;User ID=doctor;Password=;Initial Catalog=fgmzdb";
 			OleDbConnection connhisnet = new OleDbConnection(hisnetg);
 
-			string Day = DateTime.Now.ToShortDateString();
-			string Time = DateTime.Now.ToLongTimeString();
+			string Day = DateTime.Now.ToString("yyyy-M-d");
+			string Time = DateTime.Now.ToString("H:mm:ss");
 
 			string[] myDay = Day.Split(new char[] { '-', '-' });
 			string[] myTime = Time.Split(new char[] { ':', ':' });
@@ -939,7 +942,7 @@ namespace PlugIn
 
 						if (RecipeQuantity == "" || RecipeQuantity == "0") RecipeQuantity = "1";
 						else RecipeQuantity = int.Parse(RecipeQuantity).ToString().Trim();
-						if (RecipeAssembly == "" || RecipeAssembly == "0") RecipeAssembly = "1";
+						if (RecipeAssembly == "" || RecipeAssembly == "0") RecipeAssembly = "";
 						else RecipeAssembly = int.Parse(RecipeAssembly).ToString().Trim();
 
 						GetPrescribeAttributes(nodeData.ChildNodes[z], 0);
@@ -950,7 +953,7 @@ namespace PlugIn
 						// 医嘱附加信息单独比率修正
 						try
 						{
-							if (PackageCount == 1) RecipeQuantity = (int.Parse(RecipeQuantity) * int.Parse(RecipeAssembly)).ToString().Trim();
+							if (PackageCount == 1) RecipeQuantity = (int.Parse(RecipeQuantity) * int.Parse(RecipeAssembly == "" ? "1" : RecipeAssembly)).ToString().Trim();
 							else if (RecipeAssembly != "" && RecipeAssembly != "0") RecipeQuantity = int.Parse(RecipeAssembly).ToString().Trim();
 							else
 							{
@@ -1099,8 +1102,8 @@ namespace PlugIn
 			string hisnetg = "PROVIDER=SQLOLEDB.1;Data Source=hisdb.example;User ID=doctor;Password=;Initial Catalog=fgzydb";
 			OleDbConnection connhisnet = new OleDbConnection(hisnetg);
 
-			string Day = DateTime.Now.ToShortDateString();
-			string Time = DateTime.Now.ToLongTimeString();
+			string Day = DateTime.Now.ToString("yyyy-M-d");
+			string Time = DateTime.Now.ToString("H:mm:ss");
 
 			string[] myDay = Day.Split(new char[] { '-', '-' });
 			string[] myTime = Time.Split(new char[] { ':', ':' });
@@ -1184,7 +1187,7 @@ namespace PlugIn
 
 					PrescribeSql += "'" + Name + "','次',1,'" + Unit + "','次',";
 
-					PrescribeSql += "'','','" + Remark + "',0,";
+					PrescribeSql += "'',''," + (Remark == "NULL" ? Remark : "'" + Remark + "'") + ",0,";
 
 					PrescribeCall = PrescribeHead + PrescribeSql + PrescribeSql2;
 
@@ -1238,7 +1241,7 @@ namespace PlugIn
 
 						PrescribeSql += "'" + Name + "','" + Standard + "',?,'" + Unit + "','" + Frequency + "',";
 
-						PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "','" + Remark + "'," + Oneself + ",";
+						PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "'," + (Remark == "NULL" ? Remark : "'" + Remark + "'") + "," + Oneself + ",";
 
 						PrescribeCall = PrescribeHead + PrescribeSql + PrescribeSql2;
 
@@ -1292,7 +1295,7 @@ namespace PlugIn
 
 							PrescribeSql += "'" + Name + "','" + Standard + "',?,'" + Unit + "','" + Frequency + "',";
 
-							PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "','" + Remark + "'," + Oneself + ",";
+							PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "'," + (Remark == "NULL" ? Remark : "'" + Remark + "'") + "," + Oneself + ",";
 
 							PrescribeCall = PrescribeHead + PrescribeSql + PrescribeSql2;
 
@@ -1970,7 +1973,7 @@ namespace PlugIn
 						AmendPrescribeStopCmd.Parameters.AddWithValue("?", stopValues[p]);
 					AmendPrescribeStopCmd.ExecuteNonQuery();
 				}
-				catch { }
+				catch { TotalCountStop -= stopValues.Count / 2; }
 			}
 			// 开始准备构造最终的SQL将以医嘱作废记录放入医嘱作废表
 
@@ -1985,8 +1988,8 @@ namespace PlugIn
 		{
 			try
 			{
-				doctorStop = DateTime.Parse(StopTime.Trim()).ToShortDateString();
-				timeStop = DateTime.Parse(StopTime.Trim()).ToLongTimeString();
+				doctorStop = DateTime.Parse(StopTime.Trim()).ToString("yyyy-M-d");
+				timeStop = DateTime.Parse(StopTime.Trim()).ToString("H:mm:ss");
 
 				string[] myDay = doctorStop.Split(new char[] { '-', '-' });
 				string[] myTime = timeStop.Split(new char[] { ':', ':' });

@@ -32,7 +32,7 @@ namespace PlugIn
 		/// </summary>
 		private System.ComponentModel.Container components = null;
 
-		const string connString="Data Source=his.example; User Id=HIS; Password=<password>;";
+		readonly string connString=System.Configuration.ConfigurationManager.AppSettings["HIS"];
 		string zhuyuanId="";
 		DateTime oldTimeStart=System.DateTime.Now;
 		DateTime oldTimeEnd=System.DateTime.Now;
@@ -233,12 +233,13 @@ namespace PlugIn
 
 		
 		/// <summary>
-		/// This is called through DoUpData's BeginInvoke, not on the thread that shows the form. If
-		/// the query fails, the list stays empty.
+		/// This is called through DoUpData's BeginInvoke, not on the thread that shows the form, so
+		/// the list is changed on its own thread. If the query fails, the list stays empty.
 		/// </summary>
 		public void UpdateData()
 		{
-			listViewSelect.Items.Clear();
+			if(listViewSelect.InvokeRequired) listViewSelect.Invoke(new MethodInvoker(listViewSelect.Items.Clear));
+			else listViewSelect.Items.Clear();
 			dataTable.Clear();
 
 			string conn="";
@@ -268,18 +269,22 @@ namespace PlugIn
 				MessageBox.Show(mye.Source+":"+mye.ToString());
 				return;
 			}
-			for(int i=0;i < dataTable.Rows.Count;i++)					
+			MethodInvoker fill=delegate
 			{
-				// Rows flagged "1" stay in dataTable but are never listed, so they cannot be
-				// checked or inserted.
-				if(dataTable.Rows[i]["SUBTBL_FLAG"].ToString().Trim() != "1")
+				for(int i=0;i < dataTable.Rows.Count;i++)					
 				{
-					ListViewItem item=new ListViewItem(new string[]{dataTable.Rows[i]["COMB_NO"].ToString(),dataTable.Rows[i]["MO_DATE"].ToString(),dataTable.Rows[i]["DOC_NAME"].ToString(),dataTable.Rows[i]["ITEM_NAME"].ToString()});
-					item.Tag=dataTable.Rows[i];
-					listViewSelect.Items.Add(item);
+					// Rows flagged "1" stay in dataTable but are never listed, so they cannot be
+					// checked or inserted.
+					if(dataTable.Rows[i]["SUBTBL_FLAG"].ToString().Trim() != "1")
+					{
+						ListViewItem item=new ListViewItem(new string[]{dataTable.Rows[i]["COMB_NO"].ToString(),dataTable.Rows[i]["MO_DATE"].ToString(),dataTable.Rows[i]["DOC_NAME"].ToString(),dataTable.Rows[i]["ITEM_NAME"].ToString()});
+						item.Tag=dataTable.Rows[i];
+						listViewSelect.Items.Add(item);
+					}
 				}
-			}
-	
+			};
+			if(listViewSelect.InvokeRequired) listViewSelect.Invoke(fill);
+			else fill();
 		}
 
 		public string 住院号
@@ -388,9 +393,9 @@ namespace PlugIn
 						//store the comb_no
 						if(ro["COMB_NO"].GetType()!=typeof(System.DBNull))combNoArray.Add(ro["COMB_NO"].ToString());
 					}
-					// This takes the last child as the group's ITEM. That holds only while rows of
+					// This takes the last ITEM as the group's ITEM. That holds only while rows of
 					// one group arrive together, which the query's "order by COMB_NO" keeps true.
-					nodeItem=node.ChildNodes[node.ChildNodes.Count-1];
+					nodeItem=node.SelectSingleNode("ITEM[last()]");
 					nodeItem.InnerXml+="<SUBITEM><Mark/><MarkTime/><MarkTimeUnit/><Advert/><Result/><Name></Name><PackDosage/><PackUnit/><OneDosage></OneDosage><OneDosageUnit></OneDosageUnit><Office/><Manufacturer/><Location/><Code></Code></SUBITEM>";
 					XmlNode nodeSubItem=nodeItem.ChildNodes[nodeItem.ChildNodes.Count-1];
 					if(ro["ITEM_NAME"].GetType()!=typeof(System.DBNull))nodeSubItem.SelectSingleNode("Name").InnerText=ro["ITEM_NAME"].ToString();
@@ -410,7 +415,7 @@ namespace PlugIn
 			docYuanshi=new XmlDocument();
 			docYuanshi.AppendChild(docYuanshi.CreateXmlDeclaration("1.0","gb2312",null));
 			docYuanshi.InnerXml+=node.OuterXml;
-			docYuanshi.Save("c:\\ttt.xml");
+			docYuanshi.Save(System.IO.Path.Combine(System.IO.Path.GetTempPath(),"ttt.xml"));
 			return node;
 		}
 
@@ -472,6 +477,7 @@ namespace PlugIn
 		/// </summary>
 		private void Callback(IAsyncResult ia)
 		{
+			if(label1.InvokeRequired) { label1.BeginInvoke(new AsyncCallback(Callback),new object[]{ia}); return; }
 			this.label1.Visible=false;
 			this.progressBar1.Visible=false;
 			this.dateTimePicker1.Enabled=true;

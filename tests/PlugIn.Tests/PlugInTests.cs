@@ -23,10 +23,8 @@ public class PlugInTests
 
 	public PlugInTests()
 	{
-		// The workstations' short date pattern, which PrescribeSubmit splits on '-'
-		CultureInfo culture = (CultureInfo)CultureInfo.GetCultureInfo("zh-CN").Clone();
-		culture.DateTimeFormat.ShortDatePattern = "yyyy-M-d";
-		Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture = culture;
+		// Dates and times in another form than the workstations' yyyy-M-d and H:mm:ss
+		Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture = CultureInfo.GetCultureInfo("en-US");
 		Sql("fgmzdb", "DELETE FROM 门诊_处方临时帐");
 		Sql("doctor", "DELETE FROM 住院_新增医嘱表; DELETE FROM 住院_医嘱废止表");
 		ClassPlugIn.TBase.old门诊号 = null;
@@ -97,10 +95,10 @@ public class PlugInTests
 	[Fact]
 	public void RecipeQuantitiesFollowPackageSize()
 	{
-		// single: 包装量 1 gives TotalDosage x AssemblyCount, else AssemblyCount; group: OneDosage x TotalDosage / 包装量, rounded up, 剂量 each item's own
+		// single: 包装量 1 gives TotalDosage x AssemblyCount, else AssemblyCount or TotalDosage / 包装量; group: OneDosage x TotalDosage / 包装量; rounded up, 剂量 each item's own
 		Submit(Outpatient, Action("Recipe", "医生甲", Item("TID", "口服", "3", "2", Sub("Y0003", "氯化钠注射液", "1")), Item("TID", "口服", "30", "", Sub("Y0001", "阿莫西林胶囊", "1")),
 			Item("QD", "静滴", "5", "", Sub("Y0004", "葡萄糖注射液", "4"), Sub("Y0004", "葡萄糖注射液", "5"), Sub("Y0003", "氯化钠注射液", "2"))));
-		Assert.Equal("Y0003 6 1|Y0001 1 1|Y0004 2 4|Y0004 3 5|Y0003 10 2", Text(Sql("fgmzdb", "SELECT 代码, 数量, 剂量 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
+		Assert.Equal("Y0003 6 1|Y0001 2 1|Y0004 2 4|Y0004 3 5|Y0003 10 2", Text(Sql("fgmzdb", "SELECT 代码, 数量, 剂量 FROM 门诊_处方临时帐 ORDER BY 处方序号")));
 	}
 
 	[Fact]
@@ -188,12 +186,15 @@ public class PlugInTests
 	public void UploadSequenceRisesForAPatientAndRestartsForTheNext()
 	{
 		Assert.Equal("'r谷氨酰转汰酶GGT', 申请成功\n'乳酸脱氢酶LDH', 申请成功", Upload("肝功能三号", "0000000002"));
+		Func<object> connections = () => Sql("fgmzdb", "SELECT count(*) FROM pg_stat_activity WHERE datname IN ('fgmzdb', 'doctor')").Rows[0][0];
+		object open = connections();
 		Upload("血常规", "0000000002");
 		Upload("凝血三项", "0000000003");
 		DataTable t = Sql("fgmzdb", "SELECT 处方编号, 门诊号, 处方序号, 代码 FROM 门诊_处方临时帐 ORDER BY 门诊号, 处方序号");
 		string first = t.Rows[0][0].ToString(), next = t.Rows[3][0].ToString();
 		Assert.NotEqual(first, next);
 		Assert.Equal(first + " 0000000002 1 031505|" + first + " 0000000002 2 031501|" + first + " 0000000002 3 H00042|" + next + " 0000000003 1 H00220", Text(t));
+		Assert.Equal(open, connections());	// each upload closes what it opened
 	}
 
 	[Fact]
@@ -242,14 +243,23 @@ public class PlugInTests
 
 	static string Folder([CallerFilePath] string source = "") { return Path.GetDirectoryName(source); }
 
-	static FormSelect Select()
+	// Shows the form, whose Load queries on a pool thread, and closes it once 插入 is enabled again
+	static FormSelect Select(string patient = "Z0001")
 	{
-		Directory.CreateDirectory("c:");	// GetActionNode saves c:\ttt.xml, under MONO_IOMAP=all c:/ttt.xml in the working folder
+		CultureInfo culture = (CultureInfo)CultureInfo.GetCultureInfo("zh-CN").Clone();
+		culture.DateTimeFormat.ShortDatePattern = "yyyy-M-d";	// the workstations' short date pattern
+		Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture = culture;
+		System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = true;
 		FormSelect form = new FormSelect(Global("").DocumentElement);
-		form.住院号 = "Z0001";
+		form.住院号 = patient;
 		form.StartTime = new DateTime(2024, 5, 1);
 		form.EndTime = new DateTime(2024, 5, 31);
-		form.UpdateData();
+		System.Windows.Forms.Control insert = form.Controls["button1"];
+		System.Windows.Forms.Timer wait = new System.Windows.Forms.Timer { Interval = 100 };
+		int ticks = 0;
+		wait.Tick += delegate { if (insert.Enabled || ++ticks > 100) { wait.Stop(); form.Close(); } };
+		form.Shown += delegate { wait.Start(); };
+		form.ShowDialog();
 		return form;
 	}
 
@@ -279,6 +289,12 @@ public class PlugInTests
 		form.listViewSelect.Items[3].Checked = true;
 		XmlNode item = form.GetActionNode().ChildNodes[1];
 		Assert.Equal("ITEM . 口服 1 2", item.Name + " " + Attr(item, "Frequency") + " " + Attr(item, "Usage") + " " + item.ChildNodes.Count + " " + item.SelectSingleNode("SUBITEM/OneDosage").InnerText);
+		// a drug row between two item rows of one group
+		Sql("his", "DELETE FROM ipmomdod WHERE patient_no='Z0002'; INSERT INTO ipmomdod (patient_no, mo_order, comb_no, mo_date, doc_code, doc_name, item_type, item_code, item_name, subtbl_flag) VALUES "
+			+ "('Z0002', 1, 'C06', '2024-05-03', '4037', '医生甲', '1', 'Y0004', '葡萄糖注射液', '0'), ('Z0002', 2, 'C06', '2024-05-03', '4037', '医生甲', '2', 'Y0001', '阿莫西林胶囊', '0'), ('Z0002', 3, 'C06', '2024-05-03', '4037', '医生甲', '1', 'Y0003', '氯化钠注射液', '0')");
+		form = Select("Z0002");
+		form.listViewSelect.Items[0].Checked = true;
+		Assert.Equal("ITEM Y0004 Y0003|NAMED Y0001", string.Join("|", form.GetActionNode().ChildNodes.Cast<XmlNode>().Skip(1).Select(n => n.Name + " " + string.Join(" ", n.SelectNodes(".//Code").Cast<XmlNode>().Select(c => c.InnerText)))));
 	}
 
 	[Fact]
