@@ -118,6 +118,8 @@ Public Class RuleTests
         Assert.Equal("Condition: 1=1  AND spot_num='01' AND room_num='003' AND subject='SX'", Last())
     End Sub
 
+    Const Grade As String = "COALESCE(NULLIF(Student.EnterDate,''),'200'+LEFT(Student.stu_code,1))"
+
     ' A grade adds the grade term (not while the grade box is hidden), which after 更新数据库 selects that grade's students;
     ' the place tree in source mode is rebuilt for the grade and gets the grade itself.
     <Fact>
@@ -125,10 +127,12 @@ Public Class RuleTests
         If Remote() Then Return
         Dim t As frmBarTree = NewTree("地区学校树", True)
         Assert.Equal({"<全部>", "2004级", "2005级", "2006级"}, t.cboGrade.Items.Cast(Of DataRowView)().Select(Function(r) r("m")))
+        t.cboGrade.SelectedIndex = 1
+        Assert.Equal("Condition: 1=1  AND " & Grade & "='2004'", Last())
         ClickRow(t, "兰州市", True)
         ClickRow(t, "兰州市/兰州第二中学")
         t.cboGrade.SelectedIndex = 2
-        Assert.Equal("Condition: 1=1  AND reg_code='621' AND sch_code='621002' AND COALESCE(NULLIF(Student.EnterDate,''),'200'+LEFT(Student.stu_code,1))='2005'", Last())
+        Assert.Equal("Condition: 1=1  AND reg_code='621' AND sch_code='621002' AND " & Grade & "='2005'", Last())
         U.DBAccess.QueryData(UndoUpdate)
         Try
             OnModal(Reply(DialogResult.Yes))
@@ -152,6 +156,13 @@ Public Class RuleTests
         Assert.Equal("Grade:2004", Last())
         Assert.Equal("第003考场", Children(t, "兰州第一考点"))
         Assert.Equal("第001考场", Children(t, "天水第一考点"))
+
+        ' the place tree rebuilt for a grade no longer holds the clicked room
+        t.CreateTree("考场考点学校树", True, Host)
+        ClickRow(t, "兰州第一考点", True)
+        ClickRow(t, "兰州第一考点/第003考场")
+        t.cboGrade.SelectedIndex = 2
+        Assert.Equal("Condition: 1=1  AND " & Grade & "='2005'", Last())
     End Sub
 
     ' An empty EduInfo field in Config.xml opens 系统设置 (a dialog) while the window loads, before "就绪！".

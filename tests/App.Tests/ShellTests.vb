@@ -102,20 +102,27 @@ Public Class ShellTests
         U.DBAccess.QueryData(UndoUpdate)
         Try
             Dim lvStatus As String = ""
-            OnModal(Sub(f)
-                        Dim lvDialog As frmAlterTable = f
-                        lvDialog.btnSure.PerformClick()
-                        lvStatus = lvDialog.stbInfo.Panels(0).Text
-                        f.Close()
-                    End Sub, Reply(DialogResult.Yes))
-            Click("bitem_AlterTable")
+            Dim lvUpdate As Func(Of String) =
+                Function()
+                    OnModal(Sub(f)
+                                Dim lvDialog As frmAlterTable = f
+                                lvDialog.btnSure.PerformClick()
+                                lvStatus = lvDialog.stbInfo.Panels(0).Text
+                                f.Close()
+                            End Sub, Reply(DialogResult.Yes))
+                    Click("bitem_AlterTable")
+                    Dim lvColumns As DataTable = U.DBAccess.QueryData("SELECT table_name, column_name, character_maximum_length FROM information_schema.columns " &
+                        "WHERE table_name IN ('student', 'hisstudent') AND column_name IN ('enterdate', 'pkid', 'stu_code') ORDER BY 1, 2").Tables(0)
+                    Return String.Join("|", lvColumns.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray)))
+                End Function
+            Assert.Equal("hisstudent enterdate 10|hisstudent pkid 40|hisstudent stu_code 40|student enterdate 10|student stu_code 20", lvUpdate())
             Assert.Equal("数据库更新成功!", lvStatus)
-            Dim lvColumns As DataTable = U.DBAccess.QueryData("SELECT table_name, column_name, character_maximum_length FROM information_schema.columns " &
-                "WHERE table_name IN ('student', 'hisstudent') AND column_name IN ('enterdate', 'pkid', 'stu_code') ORDER BY 1, 2").Tables(0)
-            Assert.Equal("hisstudent enterdate 10|hisstudent pkid 40|hisstudent stu_code 40|student enterdate 10|student stu_code 20",
-                         String.Join("|", lvColumns.Rows.Cast(Of DataRow)().Select(Function(r) String.Join(" ", r.ItemArray))))
+            ' a view on pkID stops its widening: Stu_Code is widened all the same, and the error is shown
+            U.DBAccess.QueryData(UndoUpdate & "; CREATE VIEW HisIDs AS SELECT pkID FROM HisStudent")
+            Assert.Equal("hisstudent enterdate 10|hisstudent pkid 20|hisstudent stu_code 40|student enterdate 10|student stu_code 20", lvUpdate())
+            Assert.StartsWith("错误：", lvStatus)
         Finally
-            U.DBAccess.QueryData(UndoUpdate)
+            U.DBAccess.QueryData("DROP VIEW IF EXISTS HisIDs; " & UndoUpdate)
         End Try
     End Sub
 

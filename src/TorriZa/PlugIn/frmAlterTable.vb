@@ -25,6 +25,7 @@ Public Class frmAlterTable
     Private Sub btnSure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSure.Click
         Dim MsgBtn As MsgBoxResult
         Dim strSQL As String
+        Dim strErr As String = ""
         MsgBtn = MsgBox("您确定要添加?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "警告！")
 
         If MsgBtn = vbYes Then
@@ -52,17 +53,24 @@ Public Class frmAlterTable
             Catch ex As Exception
             End Try
             Try
-                ' Both widenings share one Try, so if pkID fails, Stu_Code is not altered.
                 strSQL = "ALTER TABLE HisStudent ALTER COLUMN pkID VARCHAR(40)"
                 gUserInfo.DBAccess.QueryData(strSQL)
-
+            Catch ex As Exception
+                strErr = ex.Message
+            End Try
+            Try
                 strSQL = "ALTER TABLE HisStudent ALTER COLUMN Stu_Code VARCHAR(40)"
                 gUserInfo.DBAccess.QueryData(strSQL)
             Catch ex As Exception
+                strErr = ex.Message
             End Try
 
-            ' Shown even when the ignored steps failed.
-            gUserInfo.AppInfo(Me, "数据库更新成功!")
+            ' Shown even when the ignored steps failed; a failed widening is shown instead.
+            If strErr = "" Then
+                gUserInfo.AppInfo(Me, "数据库更新成功!")
+            Else
+                gUserInfo.AppInfo(Me, "错误：" & strErr)
+            End If
 
 
         Else

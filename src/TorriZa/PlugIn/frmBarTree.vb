@@ -284,7 +284,8 @@ Public Class frmBarTree
                 End If
             End If
             ' In source mode the raw grade code goes to the host, and only for the region and
-            ' place trees. Otherwise a new condition is built from the last clicked node.
+            ' place trees. Otherwise a new condition is built from the last clicked node, or from the
+            ' root before the first click.
             If cSendSource Then
                 If cTreeType = "地区学校树" Or cTreeType = "考场考点学校树" Then
                     TreeParentForm.SetSelectCbo(cboGrade.SelectedValue)
@@ -322,6 +323,7 @@ Public Class frmBarTree
             .Rows(0).Visible = False
             .Rows(1).IsNode = True
             .Rows(1).Node.Level = 0
+            NowNode = .Rows(1).Node
         End With
     End Sub
 
@@ -425,8 +427,9 @@ Public Class frmBarTree
 
         With Tree
             ' The grid is cut back to the hidden row and the root. A rebuild after a grade change
-            ' then drops the earlier spots and rooms.
+            ' then drops the earlier spots and rooms, and the root stands for the clicked node.
             .Rows.Count = 2
+            NowNode = .Rows(1).Node
             .ExtendLastCol = True
             .AllowResizing = AllowResizingEnum.Columns
             .SelectionMode = SelectionModeEnum.Row
@@ -574,7 +577,8 @@ Public Class frmBarTree
         If blNowCreateTree Then Exit Sub
         ' Only the root exists, so there is nothing to select.
         If Tree.Rows.Count = 2 Then Exit Sub
-        ' A click on the root is moved to the first child, so NowNode is never the root.
+        ' A click on the root is moved to the first child, so NowNode is the root only until the
+        ' first click after a build.
         If Tree.Row = 1 Then Tree.Row = 2
         NowNode = Tree.Rows(Tree.Row).Node
         CreateSendCondition()

@@ -310,6 +310,7 @@ Partial Public Class frmNavigation
                         Dim obj As Object = Activator.CreateInstance(GetAssembly(location).GetType(type), _
                        System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public, Nothing, args, Nothing)
                         obj.ShowDialog()
+                        obj.Dispose()
                 End Select
                 cUserInfo.ShowErrRecord(cUserInfo)
             Catch ex As Exception
@@ -332,6 +333,7 @@ Partial Public Class frmNavigation
                 Dim obj As Object = Activator.CreateInstance(GetAssembly(location).GetType(type), _
                 System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public, Nothing, args, Nothing)
                 obj.ShowDialog()
+                obj.Dispose()
             Catch ex As Exception
                 ''显示错误
                 cParentForm.AppInfo(ex.Message, ex)
@@ -342,13 +344,13 @@ Partial Public Class frmNavigation
     Private Function GetAssembly(ByVal location As String) As System.Reflection.Assembly
         If String.Empty = location Then Return Nothing
         ' Each path's assembly is cached once loaded. A failed load is not cached, so it is tried
-        ' again on the next click.
+        ' again on the next click; its error goes to the caller.
         If cIsLoadAssembly.ContainsKey(location) = False Then
             Dim tmpAssembly As System.Reflection.Assembly
             Try
                 tmpAssembly = System.Reflection.Assembly.LoadFrom(location)
             Catch ex As Exception
-                Return Nothing
+                Throw
             End Try
             cIsLoadAssembly.Add(location, tmpAssembly)
         End If

@@ -282,6 +282,7 @@ Public Class frmClientMain
                     ' A modal form is created anew on every click and is never cached.
                     objForm = Activator.CreateInstance(GetAssembly(location).GetType(type), BindingFlags.Public Or BindingFlags.Instance, Nothing, Parameters, Nothing)
                     objForm.ShowDialog()
+                    objForm.Dispose()
             End Select
         Catch ex As Exception
             AppInfo(ex.Message, ex)
@@ -298,6 +299,7 @@ Public Class frmClientMain
         Try
             objForm = Activator.CreateInstance(GetAssembly(location).GetType(type), BindingFlags.Public Or BindingFlags.Instance, Nothing, Parameters, Nothing)
             objForm.ShowDialog()
+            objForm.Dispose()
         Catch ex As Exception
             AppInfo(ex.Message, ex)
         End Try
@@ -307,13 +309,13 @@ Public Class frmClientMain
         If String.Empty = location Then Return Nothing
         Dim lvAssembly As Assembly
         ' Assemblies are cached by full path, so each plug-in file is loaded at most once. A
-        ' failed load returns Nothing and is not cached, so the next click tries again. The
-        ' resulting exception ends up in the status bar through ShowForm's handler.
+        ' failed load is not cached, so the next click tries again. Its exception ends up in
+        ' the status bar through the caller's handler.
         If Not cIsLoadAssembly.ContainsKey(location) Then
             Try
                 lvAssembly = Assembly.LoadFrom(location)
             Catch ex As Exception
-                Return Nothing
+                Throw
             End Try
             cIsLoadAssembly.Add(location, lvAssembly)
         Else
