@@ -1187,7 +1187,7 @@ namespace PlugIn
 
 					PrescribeSql += "'" + Name + "','次',1,'" + Unit + "','次',";
 
-					PrescribeSql += "'',''," + (Remark == "NULL" ? Remark : "'" + Remark + "'") + ",0,";
+					PrescribeSql += "'',''," + Remark + ",0,";
 
 					PrescribeCall = PrescribeHead + PrescribeSql + PrescribeSql2;
 
@@ -1241,7 +1241,7 @@ namespace PlugIn
 
 						PrescribeSql += "'" + Name + "','" + Standard + "',?,'" + Unit + "','" + Frequency + "',";
 
-						PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "'," + (Remark == "NULL" ? Remark : "'" + Remark + "'") + "," + Oneself + ",";
+						PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "'," + Remark + "," + Oneself + ",";
 
 						PrescribeCall = PrescribeHead + PrescribeSql + PrescribeSql2;
 
@@ -1295,7 +1295,7 @@ namespace PlugIn
 
 							PrescribeSql += "'" + Name + "','" + Standard + "',?,'" + Unit + "','" + Frequency + "',";
 
-							PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "'," + (Remark == "NULL" ? Remark : "'" + Remark + "'") + "," + Oneself + ",";
+							PrescribeSql += "'" + ((SubmitType == "Annex") ? "出院" : StrPath) + "','" + "'," + Remark + "," + Oneself + ",";
 
 							PrescribeCall = PrescribeHead + PrescribeSql + PrescribeSql2;
 
@@ -1693,8 +1693,8 @@ namespace PlugIn
 			}
 			catch { return false; }
 
-			Remark = Remark.Replace("'", "''");
 			if (Remark == "") Remark = "NULL";
+			else Remark = "'" + Remark.Replace("'", "''") + "'";
 
 			//获取类别和名称以及规格
 			if (TypeID == "")
