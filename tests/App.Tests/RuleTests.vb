@@ -1,4 +1,4 @@
-' The shell's rules (issue 5 part 7): navigation filtering, embedded forms, the unit tree's conditions, CheckConfig and
+' The shell's rules: navigation filtering, embedded forms, the unit tree's conditions, CheckConfig and
 ' the status messages. Each test runs in a child process (ShellBase.Remote).
 
 Public Class RuleTests

@@ -1,11 +1,11 @@
-' The shell's jobs A1-A9 (../../../shared/PLAN.md part A) and the external programs it starts (issue 7), on the local
+' What the shell does for its user, and the external programs it starts, on the local
 ' PostgreSQL (db-setup.sh) under Xvfb. Each test runs in a child process (ShellBase.Remote).
 
 Public Class ShellTests
     Inherits ShellBase
 
     <Fact>
-    Public Sub A1_Start_ShowsUserUnitBlankFormAndBars()
+    Public Sub Start_ShowsUserUnitBlankFormAndBars()
         If Remote() Then Return
         Start()
         Assert.Equal("甘肃省教育考试院", Main.labCaption.Text)
@@ -18,7 +18,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub A2_Navigation_GroupsEntriesEmbeddedAndDialogForms()
+    Public Sub Navigation_GroupsEntriesEmbeddedAndDialogForms()
         If Remote() Then Return
         Start()
         Dim lvNavigation As frmNavigation = Container("Navigation").Control
@@ -50,7 +50,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub A2_Navigation_FailureGoesToStatusBar()
+    Public Sub Navigation_FailureGoesToStatusBar()
         If Remote() Then Return
         Start(setup:=Sub() U.AppPath = Copies("SysConfig.xml", "<Type>ExamModule.frmPlainModule</Type><Grade>2</Grade><ParentID>1</ParentID>", "<Type>ExamModule.frmMissing</Type><Grade>2</Grade><ParentID>1</ParentID>"))
         Click("bSchool")
@@ -61,7 +61,7 @@ Public Class ShellTests
     ' The modules ask for their trees: 学生信息 the region tree (conditions), 座次编排 the place tree (selected node),
     ' 成绩合分 the subject tree.
     <Fact>
-    Public Sub A3_UnitTree_ModulesGetTheirTreesAndWhatANodeClickSends()
+    Public Sub UnitTree_ModulesGetTheirTreesAndWhatANodeClickSends()
         If Remote() Then Return
         Start()
         Click("bStudent")
@@ -79,7 +79,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub A4_Menu_ToolbarItemsOpenTheirFormsAsDialogs()
+    Public Sub Menu_ToolbarItemsOpenTheirFormsAsDialogs()
         If Remote() Then Return
         Start()
         Dim lvOpened As New List(Of String)
@@ -96,7 +96,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub A5_UpdateDatabase_AddsEnterDateAndWidensHisStudent()
+    Public Sub UpdateDatabase_AddsEnterDateAndWidensHisStudent()
         If Remote() Then Return
         Start()
         U.DBAccess.QueryData(UndoUpdate)
@@ -128,7 +128,7 @@ Public Class ShellTests
 
     ' picClose closes the last embedded form; with none left (or none at all) it falls back to the unit name.
     <Fact>
-    Public Sub A6_CloseForm_FallsBackToPreviousFormThenUnitName()
+    Public Sub CloseForm_FallsBackToPreviousFormThenUnitName()
         If Remote() Then Return
         Start()
         Click("bSchool")
@@ -150,7 +150,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub A7_StatusMessages_IconByPrefix()
+    Public Sub StatusMessages_IconByPrefix()
         If Remote() Then Return
         Start()
         For Each lvCase As String() In {({"提示：保存完毕", "icoInfo"}), ({"警告：没有数据", "icoWarn"}), ({"错误：连接失败", "icoError"}), ({"已保存", "icoInfo"})}
@@ -160,9 +160,9 @@ Public Class ShellTests
         Next
     End Sub
 
-    ' Closing asks; No keeps the window. Yes closes the database connection and starts AutoUpdateTail.exe (issue 7).
+    ' Closing asks; No keeps the window. Yes closes the database connection and starts AutoUpdateTail.exe.
     <Fact>
-    Public Sub A8_Leave_AsksThenClosesConnectionAndStartsAutoUpdateTail()
+    Public Sub Leave_AsksThenClosesConnectionAndStartsAutoUpdateTail()
         If Remote() Then Return
         Start()
         OnModal(Reply(DialogResult.No))
@@ -177,7 +177,7 @@ Public Class ShellTests
     End Sub
 
     <Fact>
-    Public Sub A9_OtherInnetTree_PutsANewUnitTreeIntoTheContainer()
+    Public Sub OtherInnetTree_PutsANewUnitTreeIntoTheContainer()
         If Remote() Then Return
         Start()
         Dim lvItem As DevComponents.DotNetBar.BaseItem = New DevComponents.DotNetBar.DockContainerItem With {.Name = "Other", .Displayed = False}
@@ -192,7 +192,7 @@ Public Class ShellTests
         Assert.Equal("兰州市 天水市", Children(lvTree, "甘肃省"))
     End Sub
 
-    ' Issue 7: 打印 starts <AppPath>\DiplomaPrint.exe (whatever the working folder), 在线更新 explorer.exe on the update page.
+    ' 打印 starts <AppPath>\DiplomaPrint.exe (whatever the working folder), 在线更新 explorer.exe on the update page.
     <Fact>
     Public Sub Menu_PrintStartsDiplomaPrintFromAppPath()
         If Remote() Then Return

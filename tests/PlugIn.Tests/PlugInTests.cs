@@ -1,4 +1,4 @@
-// Tests of the plug-in's jobs B1-B6 (docs: ../../../shared/PLAN.md part B) through ClassPlugIn and FormSelect,
+// Tests of the plug-in's work through ClassPlugIn and FormSelect, as a doctors' workstation calls them,
 // on the local PostgreSQL databases that db-setup.sh loads from stubs/Databases. FormSelect needs a display (xvfb-run).
 using System;
 using System.Data;
@@ -77,7 +77,7 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void B1_RecipeWritesSingleItemsAndGroupsAndMarksThemExecuted()
+	public void RecipeWritesSingleItemsAndGroupsAndMarksThemExecuted()
 	{
 		XmlElement a = Action("Recipe", "医生甲", Item("TID", "口服", "3", "2", Sub("Y0001", "阿莫西林胶囊", "2")),
 			Item("QD", "静滴", "3", "", Sub("Y0004", "葡萄糖注射液", "1", "皮试后"), Sub("Y0003", "氯化钠注射液", "1")));
@@ -115,7 +115,7 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void B2_InpatientOrdersWriteNamedSingleItemAndGroup()
+	public void InpatientOrdersWriteNamedSingleItemAndGroup()
 	{
 		int id = Counter("ZY_医嘱编号");
 		XmlElement a = Action("Prescribe", "医生乙", Named(".T00002", "一级护理", "QD"), Item("TID", "口服", "", "", Sub("Y0001", "阿莫西林胶囊", "0.5", "自备")),
@@ -158,7 +158,7 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void B3_DurationSetsTodaysOrdersLongTermAndDotFrequencyTemporary()
+	public void DurationSetsTodaysOrdersLongTermAndDotFrequencyTemporary()
 	{
 		Sql("doctor", "INSERT INTO 住院_新增医嘱表 (医嘱编号, 医嘱属性, 频次, 开始日期) VALUES (1, '?', 'qd', '" + Today + "'), (2, '?', '.', '" + Today + "'), (3, '?', 'qd', '20240101')");
 		new ClassPlugIn().updatePrescribeDurationProperty();
@@ -166,7 +166,7 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void B4_UploadWritesOneRequestRow()
+	public void UploadWritesOneRequestRow()
 	{
 		Assert.Equal("'血常规', 申请成功", Upload("血常规", "0000000002"));
 		Assert.Matches("^8\\d+ 0000000002 " + Today + " \\d{6} G20240001 01 内科 内科 4037 4037 1 5 H00042 血常规 次 次 15.00 1 1 1$",
@@ -228,7 +228,7 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void B5_ClinicRecordStartsTheUploaderWithItsSample()
+	public void ClinicRecordStartsTheUploaderWithItsSample()
 	{
 		string host = Path.GetFullPath(Path.Combine(Folder(), "../../examples/PlugInHost/bin/Debug/PlugInHost.exe"));
 		string log = Path.GetTempFileName();
@@ -264,7 +264,7 @@ public class PlugInTests
 	}
 
 	[Fact]
-	public void B6_FormSelectListsTheRangeAndBuildsTheCheckedGroup()
+	public void FormSelectListsTheRangeAndBuildsTheCheckedGroup()
 	{
 		FormSelect form = Select();
 		Assert.Equal("C01 阿莫西林胶囊|C02 葡萄糖注射液|C02 氯化钠注射液|C03 阿莫西林胶囊", string.Join("|", form.listViewSelect.Items.Cast<System.Windows.Forms.ListViewItem>().Select(i => i.SubItems[0].Text + " " + i.SubItems[3].Text)));
