@@ -433,8 +433,7 @@ namespace PlugIn
 			/// <returns>xml节点列表</returns>
 			public static XmlNodeList getNodes(string xPath)
 			{
-				XmlNodeList lst = doc.DocumentElement.SelectNodes(xPath);
-				return lst;
+				return doc.DocumentElement.SelectNodes(xPath);
 			}
 			/// <summary>
 			/// 载入XML文件
@@ -579,8 +578,7 @@ namespace PlugIn
 				if (errorMessage == "") errorMessage = "无法从表" + tb.TableName + "中获取" + tb.Columns[0].ColumnName + "\nsql语句为：\n" + sql;
 				TToolsOther.checkTableNotNull(tb, errorMessage);
 				clearErrorMessage();
-				string str = tb.Rows[0][0].ToString();
-				return str;
+				return tb.Rows[0][0].ToString();
 			}
 			
 			public void doSqlNonQuery(string sql0)
@@ -697,7 +695,6 @@ namespace PlugIn
 		{
 			string SubmitResult = "";
 
-			string sHIS = HISIDs;
 			string[] sHIS2;
 			string[] sHIS3 = new string[0];
 			bool IDCheck = false;
@@ -715,7 +712,7 @@ namespace PlugIn
 			int n;
 			int d;
 
-			sHIS2 = sHIS.Split(new char[] { '|', '|' });
+			sHIS2 = HISIDs.Split(new char[] { '|', '|' });
 
 			MedicineStore = DrugstoreNo;
 			try { SubmitType = nodePrescribe.Attributes.GetNamedItem("RecipeType").Value; }
@@ -830,7 +827,6 @@ namespace PlugIn
 			string myConn = "PROVIDER=SQLOLEDB.1;Data Source=203.0.113.10;User ID=doctor;Password=;Initial Catalog=doctor";
 			OleDbConnection myConnection = new OleDbConnection(myConn);
 			OleDbCommand myCmd;
-			DataTable myDt = new DataTable();
 
 			FlowMaxRecipeID = "";
 
@@ -1089,7 +1085,6 @@ namespace PlugIn
 			string myConn = "PROVIDER=SQLOLEDB.1;Data Source=hisdb.example;User ID=doctor;Password=;Initial Catalog=doctor";
 			OleDbConnection myConnection = new OleDbConnection(myConn);
 			OleDbCommand myCmd;
-			DataTable myDt = new DataTable();
 
 			ArrayList PrescribeSqls;
 			ArrayList PrescribeValues;
@@ -1785,7 +1780,6 @@ namespace PlugIn
 		private void StopRecipeFirst(string[] ExecuteStop, OleDbConnection conn, string StoppedDate, string StoppedTime)
 		{
 			string[] ExecuteStopCode;
-			DataTable PrescribeStop = new DataTable();
 			OleDbCommand PrescribeStopCmd;
 			string PrescribeStopCall = "";
 
@@ -1822,7 +1816,6 @@ namespace PlugIn
 		private void CancelRecipeFirst(string[] ExecuteCancel, OleDbConnection conn, string StoppedDate, string StoppedTime)
 		{
 			string[] ExecuteCancelCode;
-			DataTable PrescribeCancel = new DataTable();
 			OleDbCommand PrescribeCancelCmd;
 			string PrescribeCancelCall = "";
 
@@ -2217,8 +2210,7 @@ namespace PlugIn
 		{
 			try
 			{
-				string cp = zgUpload常规(XmlNodeGlobal, FormDoqLeiMain, TBase.TFeeItem.凝血三项);
-				return cp;
+				return zgUpload常规(XmlNodeGlobal, FormDoqLeiMain, TBase.TFeeItem.凝血三项);
 			}
 			catch (Exception err)
 			{
@@ -2236,8 +2228,7 @@ namespace PlugIn
 		{
 			try
 			{
-				string cp = zgUpload常规(XmlNodeGlobal, FormDoqLeiMain, TBase.TFeeItem.彩超B腹部彩超);
-				return cp;
+				return zgUpload常规(XmlNodeGlobal, FormDoqLeiMain, TBase.TFeeItem.彩超B腹部彩超);
 			}
 			catch (Exception err)
 			{

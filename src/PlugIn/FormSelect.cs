@@ -242,22 +242,20 @@ namespace PlugIn
 			else listViewSelect.Items.Clear();
 			dataTable.Clear();
 
-			string conn="";
 			string sqlstr="";
 
 			try
 			{
-				conn=connString;
 				// Comparing yyyy-MM-dd strings orders the same as the dates and includes the whole
 				// end day.
 				sqlstr="select * from ipmomdod where PATIENT_NO=:patientNo"+
 					" and to_char(MO_DATE,'YYYY-MM-DD')>='"+this.dateTimePicker1.Value.ToString("yyyy-MM-dd")+
 					"' and to_char(MO_DATE,'YYYY-MM-DD')<='"+this.dateTimePicker2.Value.ToString("yyyy-MM-dd")+
 					"' order by COMB_NO,MO_ORDER";
-				OracleConnection theConn=new OracleConnection(conn);
+				OracleConnection theConn=new OracleConnection(connString);
 
 				OracleCommand theCmd=new OracleCommand(sqlstr,theConn);
-				theCmd.Parameters.Add(new OracleParameter("patientNo",(object)this.zhuyuanId ?? string.Empty));
+				theCmd.Parameters.Add(new OracleParameter("patientNo",this.zhuyuanId ?? string.Empty));
 				OracleDataAdapter thaAdapter=new OracleDataAdapter(theCmd);
 
 				theConn.Open();
