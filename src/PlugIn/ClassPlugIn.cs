@@ -1854,7 +1854,7 @@ namespace PlugIn
 			if (ExecuteStop.Length == 0) return;
 
 
-			string doctorStop = "";
+			string dateStop = "";
 			string timeStop = "";
 
 			string[] ExecuteStopCode;
@@ -1919,10 +1919,10 @@ namespace PlugIn
 				// 本次查询的医嘱中没有一个已在作废表中
 				for (int m = 0; m < ExecuteStop.Length; m++)
 				{
-					GetStopDateTime(oldCanceled[m, 1], StoppedDate, StoppedTime, out doctorStop, out timeStop);
+					GetStopDateTime(oldCanceled[m, 1], StoppedDate, StoppedTime, out dateStop, out timeStop);
 					AmendPrescribeStopCall +=
 						"INSERT INTO 住院_医嘱废止表 (医嘱编号,住院号,停止日期,停止时间,停嘱医生,提交日期,提交时间,处理标志) VALUES (" +
-						"?,?,'" + doctorStop + "','" + timeStop + "','" + EntryID + "','" + StoppedDate + "','" + StoppedTime + "',0 );";
+						"?,?,'" + dateStop + "','" + timeStop + "','" + EntryID + "','" + StoppedDate + "','" + StoppedTime + "',0 );";
 					stopValues.Add(oldCanceled[m, 0]);
 					stopValues.Add(PatientID);
 
@@ -1947,12 +1947,12 @@ namespace PlugIn
 				{
 					if (oldCanceled[z, 3].Trim() == "1") continue;
 
-					GetStopDateTime(oldCanceled[z, 1], StoppedDate, StoppedTime, out doctorStop, out timeStop);
+					GetStopDateTime(oldCanceled[z, 1], StoppedDate, StoppedTime, out dateStop, out timeStop);
 
 
 					AmendPrescribeStopCall +=
 						"INSERT INTO 住院_医嘱废止表 (医嘱编号,住院号,停止日期,停止时间,停嘱医生,提交日期,提交时间,处理标志) VALUES (" +
-						"?,?,'" + doctorStop + "','" + timeStop + "','" + EntryID + "','" + StoppedDate + "','" + StoppedTime + "',0 );";
+						"?,?,'" + dateStop + "','" + timeStop + "','" + EntryID + "','" + StoppedDate + "','" + StoppedTime + "',0 );";
 					stopValues.Add(oldCanceled[z, 0]);
 					stopValues.Add(PatientID);
 
@@ -1977,17 +1977,17 @@ namespace PlugIn
 		/// <summary>
 		/// 停止日期和时间取停止标识的时间部分，没有时取提交日期和时间
 		/// </summary>
-		private void GetStopDateTime(string StopTime, string StoppedDate, string StoppedTime, out string doctorStop, out string timeStop)
+		private void GetStopDateTime(string StopTime, string StoppedDate, string StoppedTime, out string dateStop, out string timeStop)
 		{
 			try
 			{
-				doctorStop = DateTime.Parse(StopTime.Trim()).ToString("yyyy-M-d");
+				dateStop = DateTime.Parse(StopTime.Trim()).ToString("yyyy-M-d");
 				timeStop = DateTime.Parse(StopTime.Trim()).ToString("H:mm:ss");
 
-				string[] myDay = doctorStop.Split(new char[] { '-', '-' });
+				string[] myDay = dateStop.Split(new char[] { '-', '-' });
 				string[] myTime = timeStop.Split(new char[] { ':', ':' });
 
-				doctorStop = myDay[0] + (myDay[1].Length == 1 ? "0" + myDay[1] : myDay[1]) + (myDay[2].Length == 1 ? "0" + myDay[2] : myDay[2]);
+				dateStop = myDay[0] + (myDay[1].Length == 1 ? "0" + myDay[1] : myDay[1]) + (myDay[2].Length == 1 ? "0" + myDay[2] : myDay[2]);
 				timeStop = "";
 
 				if (myTime.Length == 3) timeStop = myTime[0] + (myTime[1].Length == 1 ? "0" + myTime[1] : myTime[1]) + (myTime[2].Length == 1 ? "0" + myTime[2] : myTime[2]);
@@ -1996,7 +1996,7 @@ namespace PlugIn
 			}
 			catch
 			{
-				doctorStop = StoppedDate;
+				dateStop = StoppedDate;
 				timeStop = StoppedTime;
 			}
 		}
