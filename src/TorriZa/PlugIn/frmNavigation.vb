@@ -46,37 +46,37 @@ Partial Public Class frmNavigation
 
         With lvBasicItem
 
-            .BackgroundStyle.BackColor1.Alpha = CType(255, Byte)
-            .BackgroundStyle.BackColor1.Color = System.Drawing.Color.FromArgb(CType(CType(240, Byte), Integer), CType(CType(241, Byte), Integer), CType(CType(245, Byte), Integer))
-            .BackgroundStyle.BackgroundImageAlpha = CType(255, Byte)
+            .BackgroundStyle.BackColor1.Alpha = 255
+            .BackgroundStyle.BackColor1.Color = System.Drawing.Color.FromArgb(240, 241, 245)
+            .BackgroundStyle.BackgroundImageAlpha = 255
             .BackgroundStyle.Border = DevComponents.DotNetBar.eBorderType.SingleLine
-            .BackgroundStyle.BorderColor.Alpha = CType(255, Byte)
+            .BackgroundStyle.BorderColor.Alpha = 255
             .BackgroundStyle.BorderColor.Color = System.Drawing.Color.White
             .BackgroundStyle.TextTrimming = System.Drawing.StringTrimming.EllipsisCharacter
 
             .Expanded = True
-            .HeaderHotStyle.BackColor1.Alpha = CType(255, Byte)
+            .HeaderHotStyle.BackColor1.Alpha = 255
             .HeaderHotStyle.BackColor1.Color = System.Drawing.Color.White
-            .HeaderHotStyle.BackColor2.Alpha = CType(255, Byte)
-            .HeaderHotStyle.BackColor2.Color = System.Drawing.Color.FromArgb(CType(CType(214, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer))
-            .HeaderHotStyle.BackgroundImageAlpha = CType(255, Byte)
+            .HeaderHotStyle.BackColor2.Alpha = 255
+            .HeaderHotStyle.BackColor2.Color = System.Drawing.Color.FromArgb(214, 215, 224)
+            .HeaderHotStyle.BackgroundImageAlpha = 255
             .HeaderHotStyle.Border = DevComponents.DotNetBar.eBorderType.None
             .HeaderHotStyle.Font = New System.Drawing.Font("宋体", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.World)
-            .HeaderHotStyle.ForeColor.Alpha = CType(255, Byte)
-            .HeaderHotStyle.ForeColor.Color = System.Drawing.Color.FromArgb(CType(CType(126, Byte), Integer), CType(CType(124, Byte), Integer), CType(CType(124, Byte), Integer))
+            .HeaderHotStyle.ForeColor.Alpha = 255
+            .HeaderHotStyle.ForeColor.Color = System.Drawing.Color.FromArgb(126, 124, 124)
             .HeaderHotStyle.TextTrimming = System.Drawing.StringTrimming.EllipsisCharacter
-            .HeaderStyle.BackColor1.Alpha = CType(255, Byte)
+            .HeaderStyle.BackColor1.Alpha = 255
             .HeaderStyle.BackColor1.Color = System.Drawing.Color.White
-            .HeaderStyle.BackColor2.Alpha = CType(255, Byte)
-            .HeaderStyle.BackColor2.Color = System.Drawing.Color.FromArgb(CType(CType(214, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(224, Byte), Integer))
-            .HeaderStyle.BackgroundImageAlpha = CType(255, Byte)
+            .HeaderStyle.BackColor2.Alpha = 255
+            .HeaderStyle.BackColor2.Color = System.Drawing.Color.FromArgb(214, 215, 224)
+            .HeaderStyle.BackgroundImageAlpha = 255
             .HeaderStyle.Border = DevComponents.DotNetBar.eBorderType.None
             .HeaderStyle.Font = New System.Drawing.Font("宋体", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.World)
-            .HeaderStyle.ForeColor.Alpha = CType(255, Byte)
-            .HeaderStyle.ForeColor.Color = System.Drawing.Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(61, Byte), Integer), CType(CType(61, Byte), Integer))
+            .HeaderStyle.ForeColor.Alpha = 255
+            .HeaderStyle.ForeColor.Color = System.Drawing.Color.FromArgb(63, 61, 61)
             .HeaderStyle.TextTrimming = System.Drawing.StringTrimming.EllipsisCharacter
 
-            .ImageIndex = CType(lvConfigSysInfo.ImagesIndex, Integer)
+            .ImageIndex = lvConfigSysInfo.ImagesIndex
             .Name = lvConfigSysInfo.MenuName
             .StockStyle = eExplorerBarStockStyle.None
             .Text = lvConfigSysInfo.Name
@@ -149,18 +149,18 @@ Partial Public Class frmNavigation
 
             .ButtonStyle = eButtonStyle.ImageAndText
             .Cursor = System.Windows.Forms.Cursors.Hand
-            .ForeColor = System.Drawing.Color.FromArgb(CType(CType(63, Byte), Integer), CType(CType(61, Byte), Integer), CType(CType(61, Byte), Integer))
+            .ForeColor = System.Drawing.Color.FromArgb(63, 61, 61)
             .HotFontUnderline = True
-            .HotForeColor = System.Drawing.Color.FromArgb(CType(CType(126, Byte), Integer), CType(CType(124, Byte), Integer), CType(CType(124, Byte), Integer))
+            .HotForeColor = System.Drawing.Color.FromArgb(126, 124, 124)
             .HotTrackingStyle = eHotTrackingStyle.Image
-            .ImageIndex = CType(lvConfigSysInfo.ImagesIndex, Integer)
+            .ImageIndex = lvConfigSysInfo.ImagesIndex
             .Name = lvConfigSysInfo.MenuName
             ' The first five characters of Name are dropped, so "成绩管理—成绩合分" shows as "成绩合分". Name
             ' must have at least five characters, or Right gets a negative length and throws.
             .Text = Microsoft.VisualBasic.Right(lvConfigSysInfo.Name, Len(lvConfigSysInfo.Name) - 5)
             ' The tooltip carries PKID as text, e.g. "26". ShowForm reads it back with Val to find
             ' the entry, so the tooltip must stay equal to the PKID.
-            .Tooltip = CStr(CType(lvConfigSysInfo.PKID, Integer))
+            .Tooltip = CStr(lvConfigSysInfo.PKID)
 
             AddHandler .Click, AddressOf Me.DoButtonItemClick
         End With
@@ -275,8 +275,8 @@ Partial Public Class frmNavigation
                             ' Remove and Add under the same PKID key store the updated entry. The
                             ' collection must be keyed by the PKID text, or Remove throws and the
                             ' steps below are skipped.
-                            cConfigSysInfoColl.Remove(CStr(CType(lvConfigSysInfo.PKID, Integer)))
-                            cConfigSysInfoColl.Add(lvConfigSysInfo, CStr(CType(lvConfigSysInfo.PKID, Integer)))
+                            cConfigSysInfoColl.Remove(CStr(lvConfigSysInfo.PKID))
+                            cConfigSysInfoColl.Add(lvConfigSysInfo, CStr(lvConfigSysInfo.PKID))
                             ' The form's name is the caption, i.e. the entry Name set above.
                             ' FormsColl is keyed by this trimmed name, which the lookup above
                             ' relies on; adding a name that is already present throws.
