@@ -325,7 +325,6 @@ Partial Public Class frmNavigation
         If String.Empty = location Or String.Empty = type Then
             Exit Sub
         Else
-            Dim tmpOpenType As Short = lvToolBarInfo.OpenType
             cUserInfo.ParentForm = cParentForm
             ' Toolbar forms always open as dialogs with the user info as their only argument.
             Dim args() As Object = New Object() {cUserInfo}
@@ -347,11 +346,7 @@ Partial Public Class frmNavigation
         ' again on the next click; its error goes to the caller.
         If cIsLoadAssembly.ContainsKey(location) = False Then
             Dim tmpAssembly As System.Reflection.Assembly
-            Try
-                tmpAssembly = System.Reflection.Assembly.LoadFrom(location)
-            Catch ex As Exception
-                Throw
-            End Try
+            tmpAssembly = System.Reflection.Assembly.LoadFrom(location)
             cIsLoadAssembly.Add(location, tmpAssembly)
         End If
         Return cIsLoadAssembly.Item(location)

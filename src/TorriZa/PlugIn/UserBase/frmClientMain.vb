@@ -185,9 +185,7 @@ Public Class frmClientMain
         Dim lvSetUPConfig As New DataSet()
         lvTableName = "SchInfo"
         Try
-            If True Then
-                lvTableName = "EduInfo"
-            End If
+            lvTableName = "EduInfo"
            
             ' Every column of the first EduInfo row in Config.xml must be non-empty, or the check
             ' fails. A missing table or an empty table throws. The rethrow keeps only the message.
@@ -293,7 +291,6 @@ Public Class frmClientMain
         location = cLocalPath & "\" & lvToolBarInfo.DllName
         Dim objForm As Object
         If (String.Empty = location) Or (String.Empty = type) Then Exit Sub
-        Dim intType As Int16 = lvToolBarInfo.OpenType
         cUserInfo.ParentForm = Me
         Dim Parameters() As Object = New Object() {cUserInfo}
         Try
@@ -312,11 +309,7 @@ Public Class frmClientMain
         ' failed load is not cached, so the next click tries again. Its exception ends up in
         ' the status bar through the caller's handler.
         If Not cIsLoadAssembly.ContainsKey(location) Then
-            Try
-                lvAssembly = Assembly.LoadFrom(location)
-            Catch ex As Exception
-                Throw
-            End Try
+            lvAssembly = Assembly.LoadFrom(location)
             cIsLoadAssembly.Add(location, lvAssembly)
         Else
             lvAssembly = cIsLoadAssembly(location)
