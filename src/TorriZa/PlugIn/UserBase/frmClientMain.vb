@@ -183,9 +183,8 @@ Public Class frmClientMain
         Dim lvTableName As String
         Dim lvDataColumn As DataColumn
         Dim lvSetUPConfig As New DataSet()
-        lvTableName = "SchInfo"
+        lvTableName = "EduInfo"
         Try
-            lvTableName = "EduInfo"
            
             ' Every column of the first EduInfo row in Config.xml must be non-empty, or the check
             ' fails. A missing table or an empty table throws. The rethrow keeps only the message.
